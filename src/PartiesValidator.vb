@@ -1,0 +1,52 @@
+Public Class PartiesValidator
+    Public Enum Type
+        Grantor = 1
+        Grantee = 2
+    End Enum
+    Dim iDocNumber As Integer
+    Dim sPartyName As String
+    Dim tPartyType As Type
+    Dim iSortOrder As Integer
+
+    Public Sub setDocID(ByVal DocID As Integer)
+        iDocNumber = DocID
+    End Sub
+
+    Public Sub setPartyName(ByVal PartyName As String)
+        sPartyName = PartyName
+    End Sub
+
+    Public Sub setPartyType(ByVal PartyType As Type)
+        tPartyType = PartyType
+    End Sub
+
+    Public Sub setSortOrder(ByVal SortOrder As Integer)
+        If SortOrder > 0 Then
+            iSortOrder = SortOrder
+        Else
+            Throw New ArgumentException("SortOrder needs to be positive: " + CStr(SortOrder))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Names over 70 characters are cut to their first 70, so an 85-character name loses its last
+    ''' 15. A name that was never set throws NullReferenceException on the Length check.
+    ''' </summary>
+    Public Function Validate() As ConversionStorage.Domain.Party
+
+        If sPartyName.Length > 70 Then
+            Dim tempName As String = sPartyName
+            Dim pName As String = tempName.Substring(0, 70)
+            Dim strComment As String = "Truncating party name"
+            sPartyName = pName
+        End If
+        Dim tempParty As New ConversionStorage.Domain.Party
+        tempParty.DocumentID = CType(iDocNumber, Integer)
+        tempParty.PartyName = CType(sPartyName, String)
+        ' The enum goes out as its number, 1 for Grantor and 2 for Grantee.
+        tempParty.PartyType = CType(tPartyType, Integer)
+        tempParty.SortOrder = iSortOrder
+        Return tempParty
+
+    End Function
+End Class
