@@ -59,23 +59,23 @@ Public Class SubdivisionsValidator
     End Sub
 
     Public Sub setTwp(ByVal Twp As String)
-
+        sTwp = Twp
     End Sub
 
     Public Sub setRge(ByVal Rge As String)
-
+        sRge = Rge
     End Sub
 
     Public Sub setSec(ByVal Sec As String)
-
+        sSec = Sec
     End Sub
 
     Public Sub setCondo(ByVal Condo As Boolean)
-
+        bCondo = Condo
     End Sub
 
     Public Sub setJurisdictionID(ByVal JurisdictionID As Integer)
-
+        iJurisdictionId = JurisdictionID
     End Sub
 
     ''' <summary>
