@@ -1,10 +1,10 @@
-''' <summary>
-''' An in-memory SQLite database, opened through the SqlClient stand-in and made from the project's
-''' schema file, holding a few instruments and states.
-''' </summary>
-Public Module TestDatabase
+Public Module TestData
 
-    Public Function Open() As SqlConnection
+    ''' <summary>
+    ''' An in-memory SQLite database, opened through the SqlClient stand-in and made from the
+    ''' project's schema file, holding a few instruments and states.
+    ''' </summary>
+    Public Function OpenDatabase() As SqlConnection
         Dim con As New SqlConnection("Data Source=:memory:")
         con.Open()
         Run(con, IO.File.ReadAllText(IO.Path.Combine(AppContext.BaseDirectory, "Schema.sql")))
@@ -15,6 +15,13 @@ Public Module TestDatabase
             Run(con, "INSERT INTO States (ID, Abbreviation, Name) VALUES (@p0, @p1, @p2)", state)
         Next
         Return con
+    End Function
+
+    ''' <summary>
+    ''' Text of the given length, "0123456789" repeated, so a cut shows which characters it kept.
+    ''' </summary>
+    Public Function Digits(ByVal length As Integer) As String
+        Return String.Concat(Enumerable.Range(0, length).Select(Function(i) CStr(i Mod 10)))
     End Function
 
     Private Sub Run(ByVal con As SqlConnection, ByVal sql As String, ByVal ParamArray values() As Object)
