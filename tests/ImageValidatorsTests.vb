@@ -21,7 +21,8 @@ Public Class ImageValidatorsTests
         Next
         v.setIndexListingID(0)
         v.setPageNumber(0)
-        Assert.Equal({0, 0}, {v.Validate().HistoricalIndexListingID, v.Validate().PageNumber})
+        Dim r = v.Validate()
+        Assert.Equal({0, 0}, {r.HistoricalIndexListingID, r.PageNumber})
     End Sub
 
     <Fact>

@@ -16,7 +16,8 @@ Public Class LookupValidatorsTests
         Dim plain As New InstrumentsValidator()
         plain.setInstrumentName("MORTGAGE", log)
         plain.setCode("MTG", log)
-        Assert.Equal({"MORTGAGE", "MTG"}, {plain.Validate().Name, plain.Validate().Code})
+        Dim i = plain.Validate()
+        Assert.Equal({"MORTGAGE", "MTG"}, {i.Name, i.Code})
         Assert.Equal(2, log.Count)
     End Sub
 
