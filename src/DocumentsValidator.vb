@@ -16,7 +16,7 @@ Public Class DocumentsValidator
     Private sRecDate As String = String.Empty
     Private sRecTime As String = String.Empty
     Private sRecTimeSuffix As String = String.Empty
-    Private dtRecordDateTime As DateTime
+    Private dtRecordDateTime As Nullable(Of DateTime) = Nothing
     Private dRecordingFee As Decimal
     Private iCustID As Integer = 0
     Private iReceiptID As Integer = 0
@@ -248,12 +248,12 @@ Public Class DocumentsValidator
     
     ''' <summary>
     ''' Empty or non-numeric text leaves the current consideration unchanged. Numeric text is
-    ''' converted with Val.
+    ''' converted with CDec, so "1,234.50" stores 1234.50.
     ''' </summary>
     Public Sub setConsideration(ByVal value As String)
         If Not String.IsNullOrEmpty(value) Then
             If IsNumeric(value) Then
-                dConsideration = Val(value & "")
+                dConsideration = CDec(value)
             End If
         End If
         
@@ -312,7 +312,7 @@ Public Class DocumentsValidator
     End Sub
     
     Public Sub setCreateDateTime(ByVal CreateDateTime As Nullable(Of DateTime), ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
-        dtCreateDateTime = CType(CreateDateTime,Nullable(Of DateTime))
+        dtCreateDateTime = CreateDateTime.GetValueOrDefault(dtCreateDateTime)
     End Sub
     
     ''' <summary>
@@ -326,7 +326,7 @@ Public Class DocumentsValidator
     End Sub
     
     Public Sub setLastModDateTime(ByVal LastModDateTime As Nullable(Of DateTime), ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
-        dtLastModDateTime = CType(LastModDateTime,Nullable(Of DateTime))
+        dtLastModDateTime = LastModDateTime.GetValueOrDefault(dtLastModDateTime)
     End Sub
     
     Public Sub setLastModID(ByVal LastModID As Integer, ByVal value As String, ByVal con As SqlClient.SqlConnection, ByVal d As String, ByVal l As List(Of ConversionLog))
@@ -334,7 +334,7 @@ Public Class DocumentsValidator
     End Sub
     
     Public Sub setValidatedDate(ByVal ValidatedDate As Nullable(Of DateTime), ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
-        dtValidatedDate = CType(ValidatedDate,Nullable(Of DateTime))
+        dtValidatedDate = ValidatedDate.GetValueOrDefault(dtValidatedDate)
     End Sub
     
     Public Sub seteVendorID(ByVal eVendorID As Integer, ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
@@ -342,7 +342,7 @@ Public Class DocumentsValidator
     End Sub
     
     Public Sub setExpirationDate(ByVal ExpirationDate As Nullable(Of DateTime), ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
-        dtExpirationDate = CType(ExpirationDate,Nullable(Of DateTime))
+        dtExpirationDate = ExpirationDate.GetValueOrDefault(dtExpirationDate)
     End Sub
     
     Public Sub setMortgageAmount(ByVal MortgageAmount As Decimal, ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
@@ -423,7 +423,8 @@ Public Class DocumentsValidator
     End Sub
     
     ''' <summary>
-    ''' Returns Nothing when no document number has been set, after adding an Invalid_Entry log.
+    ''' Returns Nothing when no document number or record date has been set, after adding an
+    ''' Invalid_Entry log.
     ''' Callers must check for Nothing before saving. CreatorID and LastModID are always written as
     ''' 1, whatever setCreatorID or setLastModID received.
     ''' </summary>

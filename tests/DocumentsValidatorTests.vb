@@ -24,11 +24,18 @@ Public Class DocumentsValidatorTests
         doc.setFileNumber("F-9", "", log)
         doc.setTitleNumber("T-1", "", log)
         doc.setCreatorID("12", "12", "", log)
+        doc.setCreateDateTime(New DateTime(2026, 3, 4), "", "", log)
+        doc.setLastModDateTime(New DateTime(2026, 3, 5), "", "", log)
+        doc.setCreateDateTime(Nothing, "", "", log)
+        doc.setLastModDateTime(Nothing, "", "", log)
+        doc.setValidatedDate(Nothing, "", "", log)
+        doc.setExpirationDate(Nothing, "", "", log)
 
         Dim d = doc.Validate(log)
         Assert.Equal({"2026-000123", "First Title Co", "Jane Roe", "12 Main St", "Suite 4", "Lansing", "MI", "48933-1234", "Rerecorded", "Farm equipment", "First Bank", "F-9", "T-1"},
                      {d.DocNum, d.ReceivedFrom, d.ReturnTo, d.ReturnAddress1, d.ReturnAddress2, d.ReturnCity, d.ReturnState, d.ReturnZip, d.Notes, d.UCCDesc, d.ReleasedBy, d.FileNumber, d.TitleNumber})
         Assert.Equal({New DateTime(2026, 3, 2), New DateTime(2026, 3, 4, 10, 30, 0), New DateTime(2026, 3, 9)}, {d.DocDate.Value, d.RecDateTime, d.DateReturned.Value})
+        Assert.Equal({New DateTime(2026, 3, 4), New DateTime(2026, 3, 5)}, {d.DateCreated, d.DateModified})
         Assert.Equal({4, 17, 1, 1}, {d.Pages, d.CustID, d.CreatorID, d.LastModID})
         Assert.Equal(1500.5D, d.Consideration)
         Assert.Empty(log)
@@ -40,6 +47,7 @@ Public Class DocumentsValidatorTests
         Using con = TestData.OpenDatabase()
             Dim doc As New DocumentsValidator()
             doc.setDocNumber("2026-000123")
+            doc.setRecordDateTime(New DateTime(2026, 3, 4))
             doc.setInstrumentName(con, "MORTGAGE")
             doc.setBook("12", log)
             doc.setPage("345", log)
@@ -51,6 +59,7 @@ Public Class DocumentsValidatorTests
 
             Dim unknown As New DocumentsValidator()
             unknown.setDocNumber("2026-000124")
+            unknown.setRecordDateTime(New DateTime(2026, 3, 4))
             unknown.setInstrumentName(con, "NO SUCH INSTRUMENT")
             Assert.Equal(1, unknown.ValidateDocInstrument(42).InstrumentId)
             Assert.Equal(9, unknown.Validate(log).DeptID)
@@ -64,6 +73,7 @@ Public Class DocumentsValidatorTests
         Using con = TestData.OpenDatabase()
             Dim doc As New DocumentsValidator()
             doc.setDocNumber("2026-000123")
+            doc.setRecordDateTime(New DateTime(2026, 3, 4))
             doc.setDepartmentID(99)
             doc.setInstrumentCode(con, "WD")
             Assert.Equal(2, doc.ValidateDocInstrument(41).InstrumentId)
@@ -76,13 +86,19 @@ Public Class DocumentsValidatorTests
     End Sub
 
     <Fact>
-    Public Sub DocumentWithoutANumberIsSkippedAndLogged()
+    Public Sub DocumentWithoutANumberOrRecordDateIsSkippedAndLogged()
         Dim log As New List(Of ConversionLog)
         Dim doc As New DocumentsValidator()
         doc.setReceivedFrom("First Title Co")
+        doc.setRecordDateTime(New DateTime(2026, 3, 4))
         Assert.Null(doc.Validate(log))
         Dim entry = Assert.Single(log)
         Assert.Equal({"Invalid_Entry", "Documents"}, {entry.Type, entry.ConversionSection})
+
+        Dim undated As New DocumentsValidator()
+        undated.setDocNumber("2026-000123")
+        Assert.Null(undated.Validate(log))
+        Assert.Equal({"2026-000123", "Invalid_Entry"}, {log(1).DocNumber, log(1).Type})
     End Sub
 
     <Fact>
@@ -91,6 +107,7 @@ Public Class DocumentsValidatorTests
         Dim template As New ConversionLog With {.DocID = 8, .DocNumber = "2026-000123", .ConversionSection = "Documents"}
         Dim doc As New DocumentsValidator()
         doc.setDocNumber("2026-000123")
+        doc.setRecordDateTime(New DateTime(2026, 3, 4))
         doc.setReturnZip("48933", log, template)
         doc.setReturnZip("4893", log, template)
         Assert.Equal("48933", doc.Validate(log).ReturnZip)
@@ -106,6 +123,7 @@ Public Class DocumentsValidatorTests
     Public Sub NotesAreAppendedAndBlanksIgnored()
         Dim doc As New DocumentsValidator()
         doc.setDocNumber("2026-000123")
+        doc.setRecordDateTime(New DateTime(2026, 3, 4))
         doc.setNotes("First")
         doc.setNotes("   ")
         doc.setNotes("Second")
@@ -116,10 +134,13 @@ Public Class DocumentsValidatorTests
     Public Sub ConsiderationFromTextTakesOnlyNumbers()
         Dim doc As New DocumentsValidator()
         doc.setDocNumber("2026-000123")
+        doc.setRecordDateTime(New DateTime(2026, 3, 4))
         doc.setConsideration("250.75")
         doc.setConsideration("n/a")
         doc.setConsideration("")
         Assert.Equal(250.75D, doc.Validate(New List(Of ConversionLog)).Consideration)
+        doc.setConsideration("1,234.50")
+        Assert.Equal(1234.5D, doc.Validate(New List(Of ConversionLog)).Consideration)
     End Sub
 
     <Fact>
