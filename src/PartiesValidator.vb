@@ -3,13 +3,13 @@ Public Class PartiesValidator
         Grantor = 1
         Grantee = 2
     End Enum
-    Dim iDocNumber As Integer
+    Dim iDocID As Integer
     Dim sPartyName As String
     Dim tPartyType As Type
     Dim iSortOrder As Integer
 
     Public Sub setDocID(ByVal DocID As Integer)
-        iDocNumber = DocID
+        iDocID = DocID
     End Sub
 
     Public Sub setPartyName(ByVal PartyName As String)
@@ -41,7 +41,7 @@ Public Class PartiesValidator
             sPartyName = pName
         End If
         Dim tempParty As New ConversionStorage.Domain.Party
-        tempParty.DocumentID = CType(iDocNumber, Integer)
+        tempParty.DocumentID = CType(iDocID, Integer)
         tempParty.PartyName = CType(sPartyName, String)
         ' The enum goes out as its number, 1 for Grantor and 2 for Grantee.
         tempParty.PartyType = CType(tPartyType, Integer)
