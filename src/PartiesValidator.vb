@@ -35,14 +35,11 @@ Public Class PartiesValidator
     Public Function Validate() As ConversionStorage.Domain.Party
 
         If sPartyName.Length > 70 Then
-            Dim tempName As String = sPartyName
-            Dim pName As String = tempName.Substring(0, 70)
-            Dim strComment As String = "Truncating party name"
-            sPartyName = pName
+            sPartyName = sPartyName.Substring(0, 70)
         End If
         Dim tempParty As New ConversionStorage.Domain.Party
-        tempParty.DocumentID = CType(iDocID, Integer)
-        tempParty.PartyName = CType(sPartyName, String)
+        tempParty.DocumentID = iDocID
+        tempParty.PartyName = sPartyName
         ' The enum goes out as its number, 1 for Grantor and 2 for Grantee.
         tempParty.PartyType = CType(tPartyType, Integer)
         tempParty.SortOrder = iSortOrder
