@@ -200,7 +200,6 @@ Public Class DocumentsValidator
     ''' and section from logTemplate.
     ''' </summary>
     Public Sub setReturnZip(ByVal ReturnZip As String, ByVal logEntries As List(Of ConversionLog), ByVal logTemplate As ConversionLog)
-        Dim conlog As ConversionLog
         If ReturnZip.Length = 0 Then
             sReturnZip = String.Empty
         ElseIf ReturnZip.Length <> 5 And ReturnZip.Length <> 10 Then
@@ -320,7 +319,7 @@ Public Class DocumentsValidator
     ''' </summary>
     Public Sub setCreatorID(ByVal CreatorID As String, ByVal value As String, ByVal d As String, ByVal l As List(Of ConversionLog))
         If IsNumeric(CreatorID) Then
-            iCreatorID = CType(Val(CType(CreatorID & "",String)),Integer)
+            iCreatorID = CInt(Val(CreatorID))
         End If
         
     End Sub
