@@ -36,14 +36,13 @@ Public Class RelatedDocsValidator
 
     ''' <summary>
     ''' The value must be numeric text of at most 20 characters; CInt throws InvalidCastException
-    ''' otherwise, and Nothing throws on the Length check. The parsed number is kept in iRelationID,
-    ''' which Validate treats as the related document ID.
+    ''' otherwise, and Nothing throws on the Length check.
     ''' </summary>
     Public Sub setRelatedDocID(ByVal RelatedDocID As String)
         If RelatedDocID.Length > 20 Then
             Throw New ArgumentOutOfRangeException("RelatedDocNumber", "RelatedDocNumber must be 20 characters or fewer")
         Else
-            iRelationID = CInt(RelatedDocID)
+            iRelatedDocID = CInt(RelatedDocID)
         End If
     End Sub
 
@@ -83,7 +82,7 @@ Public Class RelatedDocsValidator
         If iDocID > 0 Then
             ' A zero ID means no related document ID was given, so the related record must be
             ' identified by number, book or page instead.
-            If iRelationID = 0 Then
+            If iRelatedDocID = 0 Then
                 ' VB's = treats Nothing and "" as equal, and And evaluates all three sides, so
                 ' this is true only when all three fields are empty.
                 If sRelatedDocNumber = String.Empty And sRelatedBook = String.Empty And sRelatedPage = String.Empty Then
@@ -103,7 +102,7 @@ Public Class RelatedDocsValidator
                 If sRelatedDocNumber = String.Empty And sRelatedBook = String.Empty And sRelatedPage = String.Empty Then
                     tmpRelatedDoc = New ConversionStorage.Domain.RelatedDocument
                     tmpRelatedDoc.DocID = iDocID
-                    tmpRelatedDoc.RelatedDocID = iRelationID
+                    tmpRelatedDoc.RelatedDocID = iRelatedDocID
                     tmpRelatedDoc.RelatedDocNumber = sRelatedDocNumber
                     tmpRelatedDoc.RelatedBook = sRelatedBook
                     tmpRelatedDoc.RelatedPage = sRelatedPage
