@@ -29,12 +29,12 @@ Public Class HistoricalIndexListingValidator
     End Sub
     
     Public Function Validate() As Domain.HistoricalIndexListing
-        Dim hiv As New Domain.HistoricalIndexListing()
-        hiv.Name = sName
-        hiv.ParentID = iParentId
-        hiv.Restricted = bRestricted
+        Dim hil As New Domain.HistoricalIndexListing()
+        hil.Name = sName
+        hil.ParentID = iParentId
+        hil.Restricted = bRestricted
         
-        Validate = hiv
+        Validate = hil
     End Function
     
 End Class
